@@ -8,20 +8,20 @@ Public Class YL_Pay
 
     Dim p_Token_SetupFile As String = p_Token_Path + "/Setup.ini"
 
-    Dim _Token_Url As String = "http://58.247.0.18:29015/v1/token/access"
+    Public _Token_Url As String = "http://58.247.0.18:29015/v1/token/access"
 
     ''' <summary>
     ''' 请求支付URL
     ''' </summary>
-    Dim _Pay_Url As String = "http://58.247.0.18:29015/v2/poslink/transaction/pay"
+    Public _Pay_Url As String = "http://58.247.0.18:29015/v2/poslink/transaction/pay"
     ''' <summary>
     ''' 请求退款URL
     ''' </summary>
-    Dim _Refund_Url As String = "http://58.247.0.18:29015/v2/poslink/transaction/refund"
+    Public _Refund_Url As String = "http://58.247.0.18:29015/v2/poslink/transaction/refund"
     ''' <summary>
     ''' 查询URL
     ''' </summary>
-    Dim _Seek_Url As String = "http://58.247.0.18:29015/v2/poslink/transaction/query"
+    Public _Seek_Url As String = "http://58.247.0.18:29015/v2/poslink/transaction/query"
 
     ''' <summary>
     ''' 授权代码AccessToken
@@ -232,6 +232,7 @@ Public Class YL_Pay
     ''' </summary>
     Public Function get_AccessToken() As String
         Dim sToken As String = get_Save_Token()  '获取保存在本地的数据
+        If sToken <> "" Then Return sToken
         Dim oToken_Class As New YL_Token_Class
         oToken_Class.appId = AppId
         oToken_Class.timestamp = Format(Date.Now, "yyyyMMddHHmmss")

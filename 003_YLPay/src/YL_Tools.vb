@@ -30,9 +30,9 @@ Module YL_Tools
         SendMessage(ptr_Handle, WM_SYSCOMMAND, SC_MOVE + HTCAPTION, 0)
     End Sub
 
-    Public Sub showMessage(ByVal sMessage As String, Optional icon As frm_YL_Message.Message_Icon = frm_YL_Message.Message_Icon.Info, Optional sTitle As String = "系统提示", Optional oAlignment As ContentAlignment = ContentAlignment.MiddleCenter)
+    Public Sub showMessage(ByVal sMessage As String, Optional icon As frm_Message.Message_Icon = frm_Message.Message_Icon.Info, Optional sTitle As String = "系统提示", Optional oAlignment As ContentAlignment = ContentAlignment.MiddleCenter)
 
-        With New frm_YL_Message
+        With New frm_Message
             .title = sTitle
             .message = sMessage
             .mess_icon = icon
