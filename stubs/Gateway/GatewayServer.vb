@@ -15,7 +15,6 @@ Public Class GatewayServer
     Private ReadOnly _AppKey As String
     Private ReadOnly _BankOrders As New Dictionary(Of String, Dictionary(Of String, String))
     Private ReadOnly _UnionOrders As New List(Of Dictionary(Of String, Object))
-    Private ReadOnly _Tokens As New HashSet(Of String)
     Private _Seq As Integer = 0
 
     Public Sub New(ByVal nPort As Integer, ByVal sPublicKeyPem As String, ByVal sAppId As String, ByVal sAppKey As String)
@@ -71,7 +70,7 @@ Public Class GatewayServer
         Next
         If sPath.EndsWith("/v1/token/access") Then Return Token(JObject.Parse(sBody))
         If sPath.StartsWith("/v2/poslink/transaction/") Then
-            If Not _Tokens.Contains(Replace(oRequest.Headers("Authorization") & "", "OPEN-ACCESS-TOKEN AccessToken=", "")) Then
+            If Not TokenOk(Replace(oRequest.Headers("Authorization") & "", "OPEN-ACCESS-TOKEN AccessToken=", "")) Then
                 Return UnionReply("1002", "令牌无效")
             End If
             Return Union(sPath.Substring(sPath.LastIndexOf("/"c) + 1), JObject.Parse(sBody))
@@ -175,16 +174,26 @@ Public Class GatewayServer
 
     Private Function Token(ByVal oBody As JObject) As String
         Dim sSigned As String = oBody.Value(Of String)("appId") & oBody.Value(Of String)("timestamp") & oBody.Value(Of String)("nonce") & _AppKey
-        Dim sExpect As String
-        Using oSha As System.Security.Cryptography.SHA256 = System.Security.Cryptography.SHA256.Create()
-            sExpect = BitConverter.ToString(oSha.ComputeHash(Text.Encoding.UTF8.GetBytes(sSigned))).Replace("-", "").ToLower
-        End Using
-        If oBody.Value(Of String)("appId") <> _AppId OrElse oBody.Value(Of String)("signature") <> sExpect Then
+        If oBody.Value(Of String)("appId") <> _AppId OrElse oBody.Value(Of String)("signature") <> Sha256Hex(sSigned) Then
             Return New JObject From {{"errCode", "1001"}, {"errInfo", "签名验证失败"}}.ToString(Newtonsoft.Json.Formatting.None)
         End If
-        Dim sToken As String = Guid.NewGuid.ToString("N")
-        _Tokens.Add(sToken)
+        ' The token carries its expiry and a hash of it with the app key, so it still holds after
+        ' the stand-in restarts, as a real gateway's token would.
+        Dim sExpiry As String = Format(Now.AddSeconds(7200), "yyyyMMddHHmmss")
+        Dim sToken As String = sExpiry & Sha256Hex(sExpiry & _AppKey)
         Return New JObject From {{"errCode", "0000"}, {"errInfo", "成功"}, {"accessToken", sToken}, {"expiresIn", "7200"}}.ToString(Newtonsoft.Json.Formatting.None)
+    End Function
+
+    Private Shared Function Sha256Hex(ByVal sText As String) As String
+        Using oSha As System.Security.Cryptography.SHA256 = System.Security.Cryptography.SHA256.Create()
+            Return BitConverter.ToString(oSha.ComputeHash(Text.Encoding.UTF8.GetBytes(sText))).Replace("-", "").ToLower
+        End Using
+    End Function
+
+    Private Function TokenOk(ByVal sToken As String) As Boolean
+        If sToken.Length <> 78 Then Return False
+        Dim sExpiry As String = sToken.Substring(0, 14)
+        Return sExpiry > Format(Now, "yyyyMMddHHmmss") AndAlso sToken.Substring(14) = Sha256Hex(sExpiry & _AppKey)
     End Function
 
     Private Function Union(ByVal sCall As String, ByVal oBody As JObject) As String
