@@ -156,7 +156,7 @@ Module Program
                                         oForm.Close()
                                     End Sub
         AddHandler oJz.VisibleChanged, Sub(sender, e)
-                                           If Not oJz.Visible Then oForm.Close()
+                                           If oForm.Visible AndAlso Not oJz.Visible Then oForm.Close()
                                        End Sub
         oForm.Controls.Add(oJz)
         Application.Run(oForm)

@@ -25,6 +25,8 @@ Public Class Lite_Squared
                 oButt.Text = oRow("caption").ToString
                 oButt.Tag = oRow
                 oButt.Size = New Size(110, 60)
+                oButt.BackColor = Color.SteelBlue
+                oButt.ForeColor = Color.White
                 AddHandler oButt.Click, AddressOf Square_Click
                 p_Squares.Controls.Add(oButt)
             Next
