@@ -149,27 +149,20 @@ Public Class XsUiTests
 
     <Fact>
     Public Sub Attendance_card_of_the_wrong_length_gives_nothing()
-        Dim oScan As ScanVip = NewScan()
-        oScan.Para.kqCardWs.Value = "6"
-        oScan.MMM = "KQ"
-        Using Answer(Of ScanVip)(Sub(f)
-                                     f.textId.Text = "12345"
-                                     f.buttYes.PerformClick()
-                                 End Sub)
-            oScan.ShowDialog()
-        End Using
-        Assert.Equal("", oScan._Id)
-
-        oScan = NewScan()
-        oScan.Para.kqCardWs.Value = "6"
-        oScan.MMM = "KQ"
-        Using Answer(Of ScanVip)(Sub(f)
-                                     f.textId.Text = "123456"
-                                     f.buttYes.PerformClick()
-                                 End Sub)
-            oScan.ShowDialog()
-        End Using
-        Assert.Equal("123456", oScan._Id)
+        Dim Card = Function(sTyped As String) As String
+                       Dim oScan As ScanVip = NewScan()
+                       oScan.Para.kqCardWs.Value = "6"
+                       oScan.MMM = "KQ"
+                       Using Answer(Of ScanVip)(Sub(f)
+                                                    f.textId.Text = sTyped
+                                                    f.buttYes.PerformClick()
+                                                End Sub)
+                           oScan.ShowDialog()
+                       End Using
+                       Return oScan._Id
+                   End Function
+        Assert.Equal("", Card("12345"))
+        Assert.Equal("123456", Card("123456"))
     End Sub
 
     <Fact>
