@@ -46,6 +46,17 @@ Public Class BelvoNiaTests
         Return oPay
     End Function
 
+    ''' <summary>A charge never confirmed: the cashier leaves the wait window.</summary>
+    Private Function WaitingOrder(ByVal sAmount As String) As BelvoNia_Class
+        Dim oPay As BelvoNia_Class = NewPay()
+        oPay.oPay_Para.amount = sAmount
+        ' The pay code comes from the caller: no dialog, and the gateway must receive it.
+        Using Answer(Of frm_wait_Pay)(Sub(f) f.Close())
+            oPay.BelvoNia(New goods, "2899005566")
+        End Using
+        Return oPay
+    End Function
+
     <Fact>
     Public Sub Charge_confirmed_by_the_buyer_is_paid()
         Dim oPay As BelvoNia_Class = PaidOrder("1250")
@@ -56,12 +67,7 @@ Public Class BelvoNiaTests
 
     <Fact>
     Public Sub Charge_never_confirmed_ends_xxxx_when_the_wait_is_left()
-        Dim oPay As BelvoNia_Class = NewPay()
-        oPay.oPay_Para.amount = "800"
-        ' The pay code comes from the caller: no dialog, and the gateway must receive it.
-        Using Answer(Of frm_wait_Pay)(Sub(f) f.Close())
-            oPay.BelvoNia(New goods, "2899005566")
-        End Using
+        Dim oPay As BelvoNia_Class = WaitingOrder("800")
         Assert.Equal("xxxx", oPay.p_Pay_Return.respCode)
         Assert.Equal("支付失败(轮训失败代码):1", oPay.p_Pay_Return.respMsg)
     End Sub
@@ -116,11 +122,7 @@ Public Class BelvoNiaTests
 
     <Fact>
     Public Sub Refund_refused_for_an_unpaid_order_or_too_much()
-        Dim oWaiting As BelvoNia_Class = NewPay()
-        oWaiting.oPay_Para.amount = "500"
-        Using Answer(Of frm_wait_Pay)(Sub(f) f.Close())
-            oWaiting.BelvoNia(New goods, "2899001122")
-        End Using
+        Dim oWaiting As BelvoNia_Class = WaitingOrder("500")
         Dim oSeen As New List(Of String)
         Dim oPay As BelvoNia_Class = NewPay()
         oPay.oPay_Para.refundAmt = "500"
