@@ -29,10 +29,15 @@ Public Module BELBERIA_Tools
     Public Const HTCAPTION As Integer = 2
 
     Public Sub DropForm_No_Title(ByVal ptr_Handle As IntPtr)
-        ReleaseCapture()
-        ' ReleaseCapture frees the mouse from the clicked control so Windows can run its move
-        ' loop. SC_MOVE + HTCAPTION = &HF012 starts a drag as if the title bar had been grabbed.
-        SendMessage(ptr_Handle, WM_SYSCOMMAND, SC_MOVE + HTCAPTION, 0)
+        Try
+            ReleaseCapture()
+            ' ReleaseCapture frees the mouse from the clicked control so Windows can run its move
+            ' loop. SC_MOVE + HTCAPTION = &HF012 starts a drag as if the title bar had been grabbed.
+            SendMessage(ptr_Handle, WM_SYSCOMMAND, SC_MOVE + HTCAPTION, 0)
+        Catch ex As DllNotFoundException
+            ' Without user32.dll the form stays where it is.
+        Catch ex As EntryPointNotFoundException
+        End Try
     End Sub
 
 #End Region
