@@ -153,10 +153,11 @@ Public Class BelvoNia_Class
         sPara = Replace(sPara, vbCrLf, "")
         sUrl = BELBERIA_Tools.PostUrlData(Me._Seek_Url_, sPara, True, 20000, False)
         Tools.Write_Log("CMB支付返回:" & sUrl, "BELBERIA", 1024000, "APP")
+        ' Both error branches below write orderStatus into the body of the earlier reply.
+        If p_Seek_Return.body Is Nothing Then p_Seek_Return.body = New BELBERIA_Seek_Return_body
         If Mid(sUrl, 1, 4) = "ERR:" Then
             ' respCode and respMsg keep their earlier values, and only orderStatus carries the
             ' error. Because sUrl already starts with "ERR:", the status reads "ERR:ERR:...".
-            If p_Seek_Return.body Is Nothing Then p_Seek_Return.body = New BELBERIA_Seek_Return_body
             p_Seek_Return.body.orderStatus = "ERR:" & sUrl
             Exit Sub
         End If
@@ -166,7 +167,6 @@ Public Class BelvoNia_Class
         Catch ex As Exception
             Dim sErrString = Tools.get_Error_message(ex, "")
             BELBERIA_Tools.showMessage(sErrString, frm_Message.Message_Icon.Info, "系统提示", ContentAlignment.MiddleCenter)
-            If Me.p_Seek_Return.body Is Nothing Then Me.p_Seek_Return.body = New BELBERIA_Seek_Return_body
             Me.p_Seek_Return.body.orderStatus = "ERR:" & sUrl
             Tools.Write_Log("CMB支付查询发生类型转换错误:" & sErrString, "BELBERIA", 1024000, "APP")
             Exit Sub

@@ -175,13 +175,13 @@ Public Class GatewayServer
     Private Function Token(ByVal oBody As JObject) As String
         Dim sSigned As String = oBody.Value(Of String)("appId") & oBody.Value(Of String)("timestamp") & oBody.Value(Of String)("nonce") & _AppKey
         If oBody.Value(Of String)("appId") <> _AppId OrElse oBody.Value(Of String)("signature") <> Sha256Hex(sSigned) Then
-            Return New JObject From {{"errCode", "1001"}, {"errInfo", "签名验证失败"}}.ToString(Newtonsoft.Json.Formatting.None)
+            Return UnionReply("1001", "签名验证失败")
         End If
         ' The token carries its expiry and a hash of it with the app key, so it still holds after
         ' the stand-in restarts, as a real gateway's token would.
         Dim sExpiry As String = Format(Now.AddSeconds(7200), "yyyyMMddHHmmss")
         Dim sToken As String = sExpiry & Sha256Hex(sExpiry & _AppKey)
-        Return New JObject From {{"errCode", "0000"}, {"errInfo", "成功"}, {"accessToken", sToken}, {"expiresIn", "7200"}}.ToString(Newtonsoft.Json.Formatting.None)
+        Return UnionReply("0000", "成功", New Dictionary(Of String, Object) From {{"accessToken", sToken}, {"expiresIn", "7200"}})
     End Function
 
     Private Shared Function Sha256Hex(ByVal sText As String) As String
