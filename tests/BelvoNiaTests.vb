@@ -130,6 +130,7 @@ Public Class BelvoNiaTests
             oPay.BELBERIA_Refund()
         End Using
         Assert.Equal("Txxx", oPay.p_Pay_Return.respCode)
+        Assert.Equal("Txxx", oPay.p_Seek_Return.respCode)
         Assert.Equal({"1:等待支付."}, oSeen)
 
         Dim oPaid As BelvoNia_Class = PaidOrder("200")
@@ -194,6 +195,32 @@ Public Class BelvoNiaTests
             oPay.BELBERIA_Refund()
         End Using
         Assert.Equal("TXxx", oPay.p_Pay_Return.respCode)
+
+        ' The order is found, but the refund post does not get through.
+        Dim oPaid As BelvoNia_Class = PaidOrder("100")
+        oPay = NewPay()
+        oPay._Refund_Url_ = Unreachable
+        oPay.oPay_Para.refundAmt = "100"
+        Using Type_In(oPaid.oPay_Para.merOrderNo)
+            oPay.BELBERIA_Refund()
+        End Using
+        Assert.Equal("----", oPay.p_Seek_Return.respCode)
+    End Sub
+
+    <Fact>
+    Public Sub Wait_window_gives_up_at_its_query_limit_when_queries_fail()
+        Dim oPay As BelvoNia_Class = NewPay()
+        oPay.oPay_Para.merOrderNo = "60-unknown"
+        Dim oWait As New frm_wait_Pay With {.WOP = oPay}
+        oWait.Timer1.Interval = 1
+        ' Should the polling stop or never end, the test closes the window.
+        Using oLate As New Timer With {.Interval = 20000}
+            AddHandler oLate.Tick, Sub() oWait.Close()
+            oLate.Start()
+            oWait.ShowDialog()
+        End Using
+        Assert.Equal("用户放弃等待...,请查看顾客手机支付成功的信息", oWait.sReturn)
+        Assert.Equal(20, GetType(frm_wait_Pay).GetField("nTime", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(oWait))
     End Sub
 
     <Fact>

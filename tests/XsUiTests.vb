@@ -167,14 +167,16 @@ Public Class XsUiTests
 
     <Fact>
     Public Sub IC_card_number_is_read_through_the_card_dialog()
-        Dim oScan As ScanVip = NewScan()
-        oScan.Para.ICVipId.Value = "1"
-        Using Answer(Of ICCard_APP.frmScanICCard)(Sub(f)
-                                                      f.textCard.Text = "66001"
-                                                      f.buttOk.PerformClick()
-                                                  End Sub)
-            oScan.ShowDialog()
-        End Using
-        Assert.Equal("66001", oScan._Id)
+        ' Card markers set for swiped cards leave the chip's number whole.
+        For Each oScan As ScanVip In {NewScan(), NewScan(";", "?")}
+            oScan.Para.ICVipId.Value = "1"
+            Using oCard = Answer(Of ICCard_APP.frmScanICCard)(Sub(f)
+                                                                  f.textCard.Text = "66001"
+                                                                  f.buttOk.PerformClick()
+                                                              End Sub), oLeft = Answer(Of ScanVip)(Sub(f) f.Close())
+                oScan.ShowDialog()
+            End Using
+            Assert.Equal("66001", oScan._Id)
+        Next
     End Sub
 End Class

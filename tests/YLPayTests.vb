@@ -105,6 +105,8 @@ Public Class YLPayTests
         oPay.Pay_Para.merchantOrderId = oPaid.merchantOrderId
         Using Answer(Of frm_Get_Dynamic_Id)(Sub(f) f.OK_Button.PerformClick())
             Assert.Equal("OK", oPay.Seek_Pay_Err())
+            ' By the bank order number the caller passes.
+            Assert.Equal("OK", NewPay().Seek_Pay_Err(oPaid.orderId, False))
         End Using
     End Sub
 
@@ -135,6 +137,7 @@ Public Class YLPayTests
     <Fact>
     Public Sub Json_from_a_dictionary_and_success_rules()
         Assert.Equal("{""a"":""x"",""n"":100}", YL_Tools.get_Json_By_Dict(New Dictionary(Of String, Object) From {{"a", "x"}, {"n", 100}}))
+        Assert.Equal("{""a"":""C:\\x \""y\""""}", YL_Tools.get_Json_By_Dict(New Dictionary(Of String, Object) From {{"a", "C:\x ""y"""}}))
         Assert.Equal("{}", YL_Tools.get_Json_By_Dict(New Dictionary(Of String, Object)))
         Assert.Equal("", YL_Tools.get_Json_By_Dict(Nothing))
         Dim oReturn As New YL_Return With {.errCode = "00", .queryResCode = "0"}

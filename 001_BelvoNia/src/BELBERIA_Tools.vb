@@ -122,6 +122,7 @@ Public Module BELBERIA_Tools
 
             postdataStream = httpRequest.GetRequestStream
             postdataStream.Write(PostData, 0, PostData.Length)
+            postdataStream.Close()
 
             httpResponse = httpRequest.GetResponse
             ' The variable is reused for the response stream so the Finally block releases it.
@@ -136,6 +137,7 @@ Public Module BELBERIA_Tools
             ' Failures are returned, not thrown: timeouts, TLS errors and non-success HTTP
             ' statuses raised by GetResponse all come back as "ERR:" plus the message, so callers
             ' must check that prefix.
+            If TypeOf ex Is WebException AndAlso CType(ex, WebException).Response IsNot Nothing Then CType(ex, WebException).Response.Close()
             Return "ERR:" & ex.Message
         Finally
             If Not (httpRequest Is Nothing) Then

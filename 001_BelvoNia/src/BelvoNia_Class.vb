@@ -207,6 +207,8 @@ Public Class BelvoNia_Class
             BELBERIA_Tools.showMessage(sMessage, frm_Message.Message_Icon.Info, "系统提示", ContentAlignment.MiddleCenter)
             Me.p_Pay_Return.respCode = "Txxx"
             Me.p_Pay_Return.respMsg = Me.p_Seek_Return.get_Stratus
+            p_Seek_Return.respCode = p_Pay_Return.respCode
+            p_Seek_Return.respMsg = p_Pay_Return.respMsg
             Exit Sub
 
         End If
@@ -236,12 +238,13 @@ Public Class BelvoNia_Class
         Dim sUrl As String
         sUrl = BELBERIA_Tools.PostUrlData(Me._Refund_Url_, sPara, True, 20000, False)
         Tools.Write_Log("BELBERIA:" & sUrl, "BELBERIA", 1024000, "APP")
-        ' Only p_Pay_Return records this failure. p_Seek_Return still holds the successful query
-        ' reply.
+        ' The failure is copied to p_Seek_Return too, so its code no longer reads as the successful
+        ' query's "1000".
         If Mid(sUrl, 1, 4) = "ERR:" Then
             p_Pay_Return.respCode = "----"
             p_Pay_Return.respMsg = sUrl
-
+            p_Seek_Return.respCode = p_Pay_Return.respCode
+            p_Seek_Return.respMsg = p_Pay_Return.respMsg
             Exit Sub
         End If
         Try

@@ -174,8 +174,6 @@ Public Class frm_wait_Pay
                 text_TS.Text = "等待顾客支付(失败):" & Format(DateTime.Now, "HH:mm:ss") & "(" & nTime.ToString & ")耗时:" & sTimes
                 System.Threading.Thread.Sleep(100)
                 smartOneLight.Tools.Write_Log("支付失败:OD:" & OD & " auth_code:" & auth_code & " UD:" & UD & " Je:" & Je.ToString & " Op_ID:" & Op_ID, "BELBERIA", 1024000, "APP")
-                _SeekTime += 1
-                Timer1.Start()
             End If
 
             Dim Tmps As String = WOP.p_Seek_Return.body.orderStatus
@@ -248,7 +246,14 @@ Public Class frm_wait_Pay
                 Timer1.Start()
             End If
         Catch ex As Exception
-
+            ' A query that throws, or a reply without a body, does not stop the polling: it counts
+            ' toward the same query limit.
+            If Me._SeekTime >= Me._MaxSeekTime Then
+                CancWait(True)
+            Else
+                _SeekTime += 1
+                Timer1.Start()
+            End If
         End Try
     End Sub
 

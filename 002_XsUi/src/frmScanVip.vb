@@ -28,12 +28,12 @@ Public Class frmScanVip
             _MMM = value
             pic_Kq.Image = My.Resources.contact
 
-            ' LoadColor must run before MMM is set to "SEEK"; with an empty list Random.Next gets
-            ' -1 and throws.
+            ' LoadColor must run before MMM is set to "SEEK"; with an empty list there is no colour
+            ' at index 0 and the lookup throws.
             If UCase(value) = "SEEK" Then '设置消费界面标题
                 Dim id_backcolor As Short = 0
                 Dim ri As New Random
-                id_backcolor = ri.Next(_colorList.Count - 1)
+                id_backcolor = ri.Next(_colorList.Count)
                 ri = Nothing
                 Me.BackColor = _colorList(id_backcolor)
                 labTitle.Text = "(会员查询)请刷卡..."
@@ -329,10 +329,11 @@ Public Class frmScanVip
                 timer.Start()
             End If
             ' A successful chip read fills the field and confirms at once, with no keyboard input.
+            ' The number gets the card markers a swiped card has, so the marker checks keep it whole.
             If Para.isTrue(Para.ICVipId.Value) Then
                 Dim oIc As New ICCard_APP.ICProperty
                 If GetICVipId(oIc) Then
-                    textId.Text = oIc.vipInfo.vipId.Trim
+                    textId.Text = Para.CardQxy.Value.Trim & oIc.vipInfo.vipId.Trim & Para.CardHxy.Value.Trim
                     EnteYes()
                 End If
             End If

@@ -156,40 +156,41 @@ Public Class YL_Pay
         Dim sFun_Return As String = "ERROR:用户取消！"
         Dim sMode As String = ""
         For i = 1 To 3
-            Dim _frmId As New frm_Get_Dynamic_Id
-            If dUse_Od Then
-                sOrder_Id = Pay_Para.merchantOrderId
-                sMode = "商户订单号"
-            Else
-                sOrder_Id = Pay_Para.operatorId
-                sMode = "银行订单号"
-            End If
-            _frmId.set_input_ReadOnly(True)
-            _frmId.seek_Times = i
-            _frmId.seek_all_times = 3
-            _frmId.ShowMode = YL_Tools.E_Get_Id_Mode.支付失败继续查询
-            _frmId.me_Order_Id = sOrder_Id
-            _frmId.ShowDialog()
-            If _frmId.DialogResult <> Windows.Forms.DialogResult.OK Then
-                sFun_Return = "ERROR:用户取消!"
-            Else
-                Dim _form As New frm_Running
-                _form.Text = "查询支付是否成功->" + _frmId.sDynamic_Id
-                _form.title = "支付失败,查询结果"
-                _form.Show()
-                Application.DoEvents()
-                Seek_Err_Return = Seek(sMode, sOrder_Id)
-                '先查询是否成功
-                If Seek_Err_Return.is_Success("SEEK") Then
-                    sFun_Return = "OK"
+            Using _frmId As New frm_Get_Dynamic_Id
+                If dUse_Od Then
+                    sOrder_Id = Pay_Para.merchantOrderId
+                    sMode = "商户订单号"
                 Else
-                    sFun_Return = Seek_Err_Return.Show_Info()
+                    ' The bank order number is the one the caller passed in.
+                    sMode = "银行订单号"
                 End If
-                _form.Dispose()
-                If sFun_Return = "OK" Then
-                    Return "OK"
+                _frmId.set_input_ReadOnly(True)
+                _frmId.seek_Times = i
+                _frmId.seek_all_times = 3
+                _frmId.ShowMode = YL_Tools.E_Get_Id_Mode.支付失败继续查询
+                _frmId.me_Order_Id = sOrder_Id
+                _frmId.ShowDialog()
+                If _frmId.DialogResult <> Windows.Forms.DialogResult.OK Then
+                    sFun_Return = "ERROR:用户取消!"
+                Else
+                    Using _form As New frm_Running
+                        _form.Text = "查询支付是否成功->" + _frmId.sDynamic_Id
+                        _form.title = "支付失败,查询结果"
+                        _form.Show()
+                        Application.DoEvents()
+                        Seek_Err_Return = Seek(sMode, sOrder_Id)
+                        '先查询是否成功
+                        If Seek_Err_Return.is_Success("SEEK") Then
+                            sFun_Return = "OK"
+                        Else
+                            sFun_Return = Seek_Err_Return.Show_Info()
+                        End If
+                    End Using
+                    If sFun_Return = "OK" Then
+                        Return "OK"
+                    End If
                 End If
-            End If
+            End Using
         Next
         Return sFun_Return
     End Function
@@ -253,7 +254,7 @@ Public Class YL_Pay
             Return oToken_Return.accessToken
         Catch ex As Exception
             smartOneLight.Tools.Write_log_Err(ex, p_Log_Bz, "", 1024000)
-            Return sJson_Return
+            Return "ERR:" + sJson_Return
         End Try
     End Function
     ''' <summary>

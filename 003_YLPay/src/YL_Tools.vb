@@ -55,10 +55,11 @@ Module YL_Tools
         Dim sText As String = ""
         For Each kv As KeyValuePair(Of String, Object) In oDict
             sText += """" & kv.Key & """:"
-            ' Only String values are quoted. Other values are written through ToString, so the
-            ' integer 100 becomes 100. Keys and strings are inserted as they stand.
+            ' Only String values are quoted, with their quotes and backslashes escaped. Other values
+            ' are written through ToString, so the integer 100 becomes 100. Keys are inserted as
+            ' they stand.
             If kv.Value.GetType Is GetType(String) Then
-                sText += """" + kv.Value + """"
+                sText += Newtonsoft.Json.JsonConvert.ToString(kv.Value)
             Else
                 sText += kv.Value.ToString
             End If
@@ -156,6 +157,7 @@ Module YL_Tools
             Return sResult
         Catch ex As Exception
             WriteLog(ex.Message)
+            If TypeOf ex Is WebException AndAlso CType(ex, WebException).Response IsNot Nothing Then CType(ex, WebException).Response.Close()
             ' Failures, including non-success HTTP statuses raised by GetResponse, come back as
             ' text starting with "ERR:GetResponse->" instead of an exception. Callers must check
             ' that prefix before parsing JSON.
@@ -170,6 +172,7 @@ Module YL_Tools
                 oResponseStream.Dispose()
                 oResponseStream.Close()
             End If
+            If Not oPostStream Is Nothing Then oPostStream.Close()
             If Not oResponse Is Nothing Then oResponse.Close()
         End Try
     End Function
