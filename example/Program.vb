@@ -133,8 +133,13 @@ Module Program
                 oPay.Refund_Para.transactionAmount = CInt(Arg(args, 2, "0"))
                 Print(oPay.Refund())
             Case "yl-recheck"
-                oPay.Pay_Para.merchantOrderId = Arg(args, 1)
-                Console.WriteLine(oPay.Seek_Pay_Err())
+                ' yl-recheck <merchantOrderId>, or yl-recheck bank <orderId>
+                If Arg(args, 1).ToLower = "bank" Then
+                    Console.WriteLine(oPay.Seek_Pay_Err(Arg(args, 2), False))
+                Else
+                    oPay.Pay_Para.merchantOrderId = Arg(args, 1)
+                    Console.WriteLine(oPay.Seek_Pay_Err())
+                End If
                 Print(oPay.Seek_Err_Return)
         End Select
     End Sub
