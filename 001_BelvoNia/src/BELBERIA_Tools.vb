@@ -44,12 +44,8 @@ Public Module BELBERIA_Tools
 
     Public Function Gpara_V2(ByVal sParaList As List(Of BELBERIA_Para_KeyValue)) As String
         Dim sParas As String = ""
-        Dim tempString As String = ""
         For Each Para As BELBERIA_Para_KeyValue In sParaList
             sParas &= Para.getParaString_V2 & "&"
-
-            tempString &= Para.value & "&"
-
         Next
 
         ' Drops the trailing "&", so "a=1&b=2&" becomes "a=1&b=2". An empty list gives "".
@@ -117,7 +113,6 @@ Public Module BELBERIA_Tools
         Dim postdataStream As Stream = Nothing
         Dim httpResponse As HttpWebResponse = Nothing
         Dim responseStream As StreamReader = Nothing
-        Dim michaelJackson As String = ""
         Try
 
             postdataStream = httpRequest.GetRequestStream
@@ -130,8 +125,7 @@ Public Module BELBERIA_Tools
             responseStream = New StreamReader(postdataStream, System.Text.Encoding.UTF8)
 
 
-            michaelJackson = responseStream.ReadToEnd()
-            Return michaelJackson
+            Return responseStream.ReadToEnd()
 
         Catch ex As Exception
             ' Failures are returned, not thrown: timeouts, TLS errors and non-success HTTP

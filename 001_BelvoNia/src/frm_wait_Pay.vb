@@ -159,8 +159,6 @@ Public Class frm_wait_Pay
             ' run. It is started again only on outcomes that keep waiting.
             Timer1.Stop()
 
-            Dim sx As String = "", sDates As String = ""
-
             Dim aTime2 As TimeSpan = System.DateTime.Now.Subtract(dFirstTime)
             ' Milliseconds times 10000 gives ticks, so 2500 ms becomes 25,000,000 ticks and reads
             ' "2秒500毫秒".
@@ -176,12 +174,9 @@ Public Class frm_wait_Pay
                 smartOneLight.Tools.Write_Log("支付失败:OD:" & OD & " auth_code:" & auth_code & " UD:" & UD & " Je:" & Je.ToString & " Op_ID:" & Op_ID, "BELBERIA", 1024000, "APP")
             End If
 
-            Dim Tmps As String = WOP.p_Seek_Return.body.orderStatus
-
-
             ' Only "2", "4" and "7" end the wait. Every other status, including empty, falls
             ' through to the query limit check and keeps polling.
-            Select Case Tmps
+            Select Case WOP.p_Seek_Return.body.orderStatus
                 Case ""
                     text_TS.Text = "等待顾客支付:" & Format(DateTime.Now, "HH:mm:ss") & "(" & nTime.ToString & ")耗时:" & sTimes
                     System.Threading.Thread.Sleep(100)
@@ -308,7 +303,7 @@ Public Class frm_wait_Pay
         RunWait()
     End Sub
 
-    Private Sub MouseDown_Move(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Me.MouseDown, Me.MouseDown, p_Title.MouseDown, pic_Logo.MouseDown, lab_Title.MouseDown, text_OD.MouseDown, text_TD.MouseDown, text_TS.MouseDown, p_Bottom.MouseDown, lab_Bottom.MouseDown, text_UD.MouseDown, text_Je.MouseDown, p_All.MouseDown
+    Private Sub MouseDown_Move(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Me.MouseDown, p_Title.MouseDown, pic_Logo.MouseDown, lab_Title.MouseDown, text_OD.MouseDown, text_TD.MouseDown, text_TS.MouseDown, p_Bottom.MouseDown, lab_Bottom.MouseDown, text_UD.MouseDown, text_Je.MouseDown, p_All.MouseDown
         BELBERIA_Tools.DropForm_No_Title(Me.Handle)
     End Sub
 
