@@ -31,11 +31,7 @@ Public Class frmScanVip
             ' LoadColor must run before MMM is set to "SEEK"; with an empty list there is no colour
             ' at index 0 and the lookup throws.
             If UCase(value) = "SEEK" Then '设置消费界面标题
-                Dim id_backcolor As Short = 0
-                Dim ri As New Random
-                id_backcolor = ri.Next(_colorList.Count)
-                ri = Nothing
-                Me.BackColor = _colorList(id_backcolor)
+                Me.BackColor = _colorList(New Random().Next(_colorList.Count))
                 labTitle.Text = "(会员查询)请刷卡..."
                 pic_Kq.Image = My.Resources.contact
             End If
@@ -109,7 +105,7 @@ Public Class frmScanVip
             buttquit_Click(Nothing, Nothing)
         End If
         If Keys.Enter = e.KeyCode Then
-            EnteYes()
+            EnterYes()
         End If
 
         ' Attendance cards have no phone mode, so F9 and F12 are ignored.
@@ -129,7 +125,7 @@ Public Class frmScanVip
         End If
 
     End Sub
-    Private Sub EnteYes()
+    Private Sub EnterYes()
 
         If UCase(MMM) = "KQ" Then
             timer.Stop()
@@ -166,8 +162,7 @@ Public Class frmScanVip
             If Mode = Enum_Mode.TEL Then
                 Return textId.Text.Trim
             End If
-            Dim sVipId As String = ""
-            sVipId = textId.Text
+            Dim sVipId As String = textId.Text
 
             ' The Length guards keep Mid from getting a negative length on empty text. Example:
             ' start "S" and end "E" turn "S123E" into "123".
@@ -177,11 +172,7 @@ Public Class frmScanVip
             If Para.CardHxy.Value.Trim <> "" AndAlso sVipId.Length > 0 Then
                 sVipId = Mid(sVipId, 1, sVipId.Length - 1)
             End If
-            If sVipId.Trim = "" Then
-                Return sVipId
-            Else
-                Return sVipId
-            End If
+            Return sVipId
         End If
     End Function
     Private Sub buttquit_Click(sender As Object, e As EventArgs) Handles buttquit.Click
@@ -264,7 +255,7 @@ Public Class frmScanVip
     End Sub
 
     Private Sub buttYes_Click(sender As Object, e As EventArgs) Handles buttYes.Click
-        EnteYes()
+        EnterYes()
     End Sub
     Public Sub LoadColor()
         _colorList.Add(Color.Blue)
@@ -334,7 +325,7 @@ Public Class frmScanVip
                 Dim oIc As New ICCard_APP.ICProperty
                 If GetICVipId(oIc) Then
                     textId.Text = Para.CardQxy.Value.Trim & oIc.vipInfo.vipId.Trim & Para.CardHxy.Value.Trim
-                    EnteYes()
+                    EnterYes()
                 End If
             End If
         End If
@@ -404,7 +395,6 @@ Public Class frmScanVip
         timer.Start()
 
     End Sub
-    Dim oTime_Key As TimeSpan
     Dim oWatch_Key As New Stopwatch
     Private _key_times As Long = 0
 End Class
