@@ -61,10 +61,10 @@ Public Class YL_Pay
     Public Function Replace_special_Char(ByVal sString As String, Optional ByVal sReplace_Bz As String = "", Optional ByVal sUser_Ext_ReplaceString As String = "") As String
         '首先定义要特殊处理的INI字符串
         Dim sYLChar As String = "~!@#$%^&*_+ =?/\-',;.""" + sUser_Ext_ReplaceString
-        Dim sArrYLChair() As Char = sYLChar.ToCharArray
+        Dim sArrYLChar() As Char = sYLChar.ToCharArray
         Dim sIniString As String = sString
         Dim sCharDo As String
-        For Each sCharDo In sArrYLChair
+        For Each sCharDo In sArrYLChar
             sIniString = Replace(sIniString, sCharDo, sReplace_Bz)
         Next sCharDo
 
@@ -264,7 +264,7 @@ Public Class YL_Pay
         If My.Computer.FileSystem.DirectoryExists(p_Token_Path) = False Then
             My.Computer.FileSystem.CreateDirectory(p_Token_Path)
         End If
-        Dim smOutTime As String = Format(Date.Now.AddSeconds(CInt(nExpiresIn) - 300), "yyyy-MM-dd HH:mm:ss")
+        Dim smOutTime As String = Format(Date.Now.AddSeconds(nExpiresIn - 300), "yyyy-MM-dd HH:mm:ss")
         sToken = EnDe.EnDe.EnAes(sToken, "TOKEN_AES_KEY_16")
         smartOneLight.Tools.WIni(p_Token_SetupFile, "YL_Token", "Token", sToken)
         smartOneLight.Tools.WIni(p_Token_SetupFile, "YL_Token", "Lost", smOutTime)
@@ -290,8 +290,7 @@ Public Class YL_Pay
     End Function
 
     Private Function get_Authorization() As String
-        Dim sReturn As String = "OPEN-ACCESS-TOKEN AccessToken=" + meToken
-        Return sReturn
+        Return "OPEN-ACCESS-TOKEN AccessToken=" + meToken
     End Function
 
     Private Function get_Authorization_Type() As String
@@ -309,12 +308,12 @@ Public Class YL_Pay
     Private Function get_APP_Info_SHA256(ByVal sKey As String) As String
         Dim sReturn As String
         Dim sAppInfo As String = AppId + Timestamp + Nonce
-        Dim sAcknold As String = RSAFromPkcs8.sign(sAppInfo, sKey, "utf-8")
+        Dim sSign As String = RSAFromPkcs8.sign(sAppInfo, sKey, "utf-8")
         Return sReturn
     End Function
     Private Function get_Body_SHA256(ByVal sBody_Json As String, ByVal sKey As String) As String
-        Dim sAcknold As String = RSAFromPkcs8.sign(sBody_Json, sKey, "utf-8")
-        Return sAcknold.ToLower
+        Dim sSign As String = RSAFromPkcs8.sign(sBody_Json, sKey, "utf-8")
+        Return sSign.ToLower
     End Function
 
     '生成签名

@@ -183,7 +183,6 @@ Module YL_Tools
     Public Sub WriteLog(ByVal sText As String)
         Dim oPath As String = ""
         Dim oWrite As System.IO.StreamWriter = Nothing
-        Dim sXy As String = ""
         Dim sAppMode As String = "APP"
         Try
             ' There is one folder and one file per day under ApplicationBase\YL_Return. Any error
