@@ -41,7 +41,7 @@ Module Program
         Return 0
     End Function
 
-#Region "001_BelvoNia"
+#Region "BelvoNia"
 
     Private Sub Bank(ByVal args() As String)
         Dim oPay As New BelvoNia_Class
@@ -95,7 +95,7 @@ Module Program
 
 #End Region
 
-#Region "003_YLPay"
+#Region "YLPay"
 
     Private Sub Union(ByVal args() As String)
         Dim oPay As New YL_Pay
@@ -146,7 +146,7 @@ Module Program
 
 #End Region
 
-#Region "002_XsUi"
+#Region "XsUi"
 
     Private Sub ShowJzOk(ByVal args() As String)
         ' jzok <total> <received> <pay type> <Net|Local>

@@ -1,7 +1,7 @@
 ' Stand-in for the two payment gateways the parts talk to, which can't be had here: the bank's
-' scan-to-pay gateway of 001_BelvoNia (form posts to ...yummyOrderPay.json, yummyOrderQuery.json,
+' scan-to-pay gateway of BelvoNia (form posts to ...yummyOrderPay.json, yummyOrderQuery.json,
 ' yummyOrderRefund.json, signed SHA256withRSA with the merchant key in this folder) and the
-' card-union gateway of 003_YLPay (JSON posts to /v1/token/access and
+' card-union gateway of YLPay (JSON posts to /v1/token/access and
 ' /v2/poslink/transaction/pay, query, refund). It keeps real order state while it runs, on
 ' 127.0.0.1 only. GET /confirm?merOrderNo=... stands for the buyer confirming a bank charge.
 Imports System.Net
