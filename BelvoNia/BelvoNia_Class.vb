@@ -33,7 +33,7 @@ Public Class BelvoNia_Class
             Me.oPay_Para.tagCode = sGmid
         End If
         Dim sValue, sSign, sPara As String
-        Dim sUrl As String
+        Dim sReturn_Json As String
         With Me.oPay_Para
             .init()
         End With
@@ -66,12 +66,12 @@ Public Class BelvoNia_Class
         sPara = ""
         sPara = BELBERIA_Tools.Gpara_V2(oList)
         sPara = Replace(sPara, vbCrLf, "")
-        sUrl = BELBERIA_Tools.PostUrlData(Me._Pay_Url_, sPara, True, 20000, False)
-        Tools.Write_Log("BELBERIA:" & sUrl, "BELBERIA", 1024000, "APP")
+        sReturn_Json = BELBERIA_Tools.PostUrlData(Me._Pay_Url_, sPara, True, 20000, False)
+        Tools.Write_Log("BELBERIA:" & sReturn_Json, "BELBERIA", 1024000, "APP")
         ' A transport failure comes back as text starting with "ERR:" rather than JSON.
-        If Mid(sUrl, 1, 4) = "ERR:" Then
+        If Mid(sReturn_Json, 1, 4) = "ERR:" Then
             p_Pay_Return.respCode = "----"
-            p_Pay_Return.respMsg = sUrl
+            p_Pay_Return.respMsg = sReturn_Json
             p_Seek_Return.respCode = Me.p_Pay_Return.respCode
             p_Seek_Return.respMsg = Me.p_Pay_Return.respMsg
             Exit Sub
@@ -79,7 +79,7 @@ Public Class BelvoNia_Class
         Try
             ' This replaces the whole reply object. A reply that does not parse lands in the Catch
             ' with code "----".
-            Me.p_Pay_Return = JsonClass.JsonTools.Json_To_Object(sUrl, GetType(BelvoNia_Return))
+            Me.p_Pay_Return = JsonClass.JsonTools.Json_To_Object(sReturn_Json, GetType(BelvoNia_Return))
             p_Seek_Return.respCode = Me.p_Pay_Return.respCode
             p_Seek_Return.respMsg = Me.p_Pay_Return.respMsg
             Dim pWait As frm_wait_Pay
@@ -143,7 +143,7 @@ Public Class BelvoNia_Class
         oList.Add(BELBERIA_Tools.MPara("merOrderNo", Me.oPay_Para.merOrderNo))
         oList.Add(BELBERIA_Tools.MPara("merNo", Me.oPay_Para.merNo))
         Dim sValue, sSign, sPara As String
-        Dim sUrl As String
+        Dim sReturn_Json As String
         sValue = ""
         sValue = BELBERIA_Tools.GSingString_V2(oList)
         sSign = RSAFromPkcs8.sign_v2("yummyOrderQuery.json?" & sValue, Me.oPay_Para.privateKeyPem, "utf-8")
@@ -151,23 +151,24 @@ Public Class BelvoNia_Class
         sPara = ""
         sPara = BELBERIA_Tools.Gpara_V2(oList)
         sPara = Replace(sPara, vbCrLf, "")
-        sUrl = BELBERIA_Tools.PostUrlData(Me._Seek_Url_, sPara, True, 20000, False)
-        Tools.Write_Log("CMB支付返回:" & sUrl, "BELBERIA", 1024000, "APP")
+        sReturn_Json = BELBERIA_Tools.PostUrlData(Me._Seek_Url_, sPara, True, 20000, False)
+        Tools.Write_Log("CMB支付返回:" & sReturn_Json, "BELBERIA", 1024000, "APP")
         ' Both error branches below write orderStatus into the body of the earlier reply.
         If p_Seek_Return.body Is Nothing Then p_Seek_Return.body = New BELBERIA_Seek_Return_body
-        If Mid(sUrl, 1, 4) = "ERR:" Then
+        If Mid(sReturn_Json, 1, 4) = "ERR:" Then
             ' respCode and respMsg keep their earlier values, and only orderStatus carries the
-            ' error. Because sUrl already starts with "ERR:", the status reads "ERR:ERR:...".
-            p_Seek_Return.body.orderStatus = "ERR:" & sUrl
+            ' error. Because sReturn_Json already starts with "ERR:", the status reads
+            ' "ERR:ERR:...".
+            p_Seek_Return.body.orderStatus = "ERR:" & sReturn_Json
             Exit Sub
         End If
         Try
             ' This replaces the whole object, so codes copied in from the pay reply are lost.
-            Me.p_Seek_Return = JsonClass.JsonTools.Json_To_Object(sUrl, GetType(BELBERIA_Seek_Return))
+            Me.p_Seek_Return = JsonClass.JsonTools.Json_To_Object(sReturn_Json, GetType(BELBERIA_Seek_Return))
         Catch ex As Exception
             Dim sErrString = Tools.get_Error_message(ex, "")
             BELBERIA_Tools.showMessage(sErrString, frm_Message.Message_Icon.Info, "系统提示", ContentAlignment.MiddleCenter)
-            Me.p_Seek_Return.body.orderStatus = "ERR:" & sUrl
+            Me.p_Seek_Return.body.orderStatus = "ERR:" & sReturn_Json
             Tools.Write_Log("CMB支付查询发生类型转换错误:" & sErrString, "BELBERIA", 1024000, "APP")
             Exit Sub
         End Try
@@ -235,20 +236,20 @@ Public Class BelvoNia_Class
         Dim sPara As String = ""
         sPara = BELBERIA_Tools.Gpara_V2(oList)
         sPara = Replace(sPara, vbCrLf, "")
-        Dim sUrl As String
-        sUrl = BELBERIA_Tools.PostUrlData(Me._Refund_Url_, sPara, True, 20000, False)
-        Tools.Write_Log("BELBERIA:" & sUrl, "BELBERIA", 1024000, "APP")
+        Dim sReturn_Json As String
+        sReturn_Json = BELBERIA_Tools.PostUrlData(Me._Refund_Url_, sPara, True, 20000, False)
+        Tools.Write_Log("BELBERIA:" & sReturn_Json, "BELBERIA", 1024000, "APP")
         ' The failure is copied to p_Seek_Return too, so its code no longer reads as the successful
         ' query's "1000".
-        If Mid(sUrl, 1, 4) = "ERR:" Then
+        If Mid(sReturn_Json, 1, 4) = "ERR:" Then
             p_Pay_Return.respCode = "----"
-            p_Pay_Return.respMsg = sUrl
+            p_Pay_Return.respMsg = sReturn_Json
             p_Seek_Return.respCode = p_Pay_Return.respCode
             p_Seek_Return.respMsg = p_Pay_Return.respMsg
             Exit Sub
         End If
         Try
-            pRefund_Return = JsonClass.JsonTools.Json_To_Object(sUrl, GetType(BELBERIA_Refund_Return))
+            pRefund_Return = JsonClass.JsonTools.Json_To_Object(sReturn_Json, GetType(BELBERIA_Refund_Return))
             If Me.pRefund_Return.respCode = "1000" Then
                 Me.p_Pay_Return.respCode = Me.pRefund_Return.respCode
                 Me.p_Pay_Return.respMsg = Me.pRefund_Return.respMsg
