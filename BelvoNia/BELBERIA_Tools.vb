@@ -76,10 +76,10 @@ Public Module BELBERIA_Tools
     End Function
 
     Public Function MPara(ByVal sKey As String, ByVal sValue As String) As BELBERIA_Para_KeyValue
-        Dim oAliPara As BELBERIA_Para_KeyValue = New BELBERIA_Para_KeyValue
-        oAliPara.key = sKey
-        oAliPara.value = sValue
-        Return oAliPara
+        Dim oPara As New BELBERIA_Para_KeyValue
+        oPara.key = sKey
+        oPara.value = sValue
+        Return oPara
     End Function
 
     Private Function ValidateServerCertificate(ByVal sender As Object, ByVal certificate As System.Security.Cryptography.X509Certificates.X509Certificate, ByVal chain As System.Security.Cryptography.X509Certificates.X509Chain, ByVal osslPolicyErrors As System.Net.Security.SslPolicyErrors) As Boolean
